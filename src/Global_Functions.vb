@@ -4,6 +4,27 @@ Imports System.Text
 
 Module Global_Functions
 
+    Public Enum VersionType
+        eTdsFinalAccounts = 1
+        eVatFinalAccounts = 2
+        eTdsFinalAccountsInvV11 = 3
+    End Enum
+
+    ' The installed executable's full path, and its names, set when the install is found.
+    Public FullPath As String
+    Public EXEName As String
+    Public NewExeName As String
+    Public ProductName1 As String
+    ' The command-line argument; empty when the program runs interactively.
+    Public parameterstring As String = ""
+    ' The end of every install's executable folder: frmMain_Load builds the path as the install
+    ' folder & "\bin\debug\" & EXEName.
+    Public InstallationFolder As String = "\bin\debug\"
+    Public GlobalDataBasePath As String
+    Public GlobalDestinationPath As String
+    Public GlobalSourcePath As String
+    Public GlobalVersionType As VersionType
+
     Public Function CheckPath(ByRef SelectedPath As String, ByRef File As String) As Boolean
         ' Dir returns an empty string when nothing matches. The two parts are joined with no
         ' separator, so SelectedPath must end with one.
