@@ -6,18 +6,19 @@ Friend Class Frm_LiveUpdate
 
 	''' <summary>
 	''' Ends every running process of the program being updated, so that its files can be
-	''' replaced. Each one ended is logged.
+	''' replaced. Each one ended is logged. GetProcessesByName skips a process that ends during
+	''' the search, where reading ProcessName would throw under Mono.
 	''' </summary>
 	Public Sub deleteProcess()
-		For Each p As Process In System.Diagnostics.Process.GetProcesses()
-			If p.ProcessName = "eTDS2012" Or p.ProcessName = "eTDS2012_C" Then
+		For Each ProgramName As String In New String() {"eTDS2012", "eTDS2012_C"}
+			For Each p As Process In System.Diagnostics.Process.GetProcessesByName(ProgramName)
 				Try
 					p.Kill()
-					WriteDataToFile("Process ended : " & p.ProcessName)
+					WriteDataToFile("Process ended : " & ProgramName)
 				Catch ex As Exception
 					WriteDataToFile(ex.Message)
 				End Try
-			End If
+			Next
 		Next
 	End Sub
 

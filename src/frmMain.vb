@@ -55,6 +55,7 @@ Friend Class frmMain
                 ' Reads the key's first value, with Value as the default. A key with no values
                 ' makes subkey(0) throw, and the Catch records the message.
                 sAns = objRegKey.GetValue(subkey(0), Value)
+                objRegKey.Close()
             End If
         Catch ex As Exception
             ErrInfo = ex.Message
@@ -71,7 +72,6 @@ Friend Class frmMain
             ' Starts the helper's uninstaller without waiting for it to exit. This happens before
             ' the path is checked.
             UnInstallSyncronizationService(IO.Path.GetDirectoryName(FullPath))
-            Visible = False
 
             If Len(Trim(FullPath)) = 0 Then
                 If parameterstring = "" Then
@@ -96,6 +96,7 @@ Friend Class frmMain
                 End Select
             End If
 
+            Visible = False
             Command2.Enabled = False
             Me.cmdBrows.Enabled = False
             Dim BkPath, SourcePath As String
@@ -164,6 +165,9 @@ repeat:
 
             Dim p As Process
             For Each p In System.Diagnostics.Process.GetProcesses()
+                ' A process that ends during the scan makes ProcessName throw under Mono; it is
+                ' skipped.
+                Try
                 If p.ProcessName = "eTDS2012" Then
                     Do Until p.HasExited
                         System.Threading.Thread.Sleep(10000)
@@ -175,6 +179,8 @@ repeat:
                         System.Threading.Thread.Sleep(10000)
                     Loop
                 End If
+                Catch ex As Exception
+                End Try
 
             Next
 
@@ -209,9 +215,9 @@ repeat:
 
             ' InstallLocation is a folder, so the executable's relative path is appended. The
             ' Replace removes the doubled separator when the folder ends in "\". For example,
-            ' "C:\P\" becomes "C:\P\bin\debug\eTDS2012_C.exe". A Nothing FullPath throws here and
-            ' goes to the outer Catch.
-            If FullPath.ToLower().Contains("\bin\debug") = False Then
+            ' "C:\P\" becomes "C:\P\bin\debug\eTDS2012_C.exe". An empty one stays empty. A Nothing
+            ' FullPath throws here and goes to the outer Catch.
+            If FullPath <> "" And FullPath.ToLower().Contains("\bin\debug") = False Then
                 WriteDataToFile("FullPath : " & FullPath)
                 FullPath += "\bin\debug\eTDS2012_C.exe"
                 FullPath = FullPath.Replace("\\", "\")
@@ -225,7 +231,7 @@ repeat:
             WriteDataToFile("DestinationPath :" & destinationpath)
             WriteDataToFile("FullPath :" & FullPath)
             If parameterstring = "" Then
-                If Not IsDBNull(Trim(FullPath)) Then
+                If Trim(FullPath) <> "" Then
                     Text1.Text = "The current version of " & Trim(ProductName1) & " Found in = " & FullPath
                 Else
                     Text1.Text = "Could not locate the current version of " & Trim(ProductName1) & " " & 2024 & " on the system. Use manual method to update."
@@ -245,15 +251,15 @@ repeat:
                 WriteDataToFile(ex.Message.ToString())
             End If
         End Try
-        ' Text1 is cleared at load and only filled on success in interactive mode. An exception
-        ' therefore leaves it empty and starts the drive scan.
+        ' Text1 is cleared at load and only filled in interactive mode, when the lookup threw no
+        ' exception. An exception therefore leaves it empty and starts the drive scan.
         If Text1.Text.Trim = "" Then
             Dim drv As DriveInfo() = DriveInfo.GetDrives
             For Each d As DriveInfo In drv
-                Dim DefaultPath As String = d.RootDirectory.ToString & "\Program Files (x86)\Valrelix\eTDSReturns_Client\bin\Debug"
+                Dim DefaultPath As String = Path.Combine(d.RootDirectory.ToString, "Program Files (x86)\Valrelix\eTDSReturns_Client\bin\Debug")
                 If PathNotFound = False And Directory.Exists(DefaultPath) Then
                     PathNotFound = True
-                    FullPath = DefaultPath
+                    FullPath = DefaultPath & "\" & EXEName
                     If parameterstring <> "" Then
                         parameterstring = DefaultPath
                     End If
@@ -292,6 +298,7 @@ repeat:
             Dim subkey As String() = objRegKey.GetValueNames()
             If objRegKey Is Nothing = False Then
                 sAns = objRegKey.GetValue(slocation, "")
+                objRegKey.Close()
             End If
         Catch ex As Exception
             ErrInfo = ex.Message

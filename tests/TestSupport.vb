@@ -22,14 +22,21 @@ Module TestSupport
         Dim Root As String = NewFolder()
         Directory.CreateDirectory(Root & "\bin\debug")
         File.WriteAllText(Root & "\bin\debug\eTDS2012_C.exe", "old")
-        Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\" & UninstallKey, False)
-        Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\Wow6432Node\" & UninstallKey, False)
+        RemoveUninstallEntries()
         ' Mono writes a key to its files when the key is closed.
         Using Key As RegistryKey = Registry.LocalMachine.CreateSubKey(RegistryKeyPath)
             Key.SetValue("InstallLocation", Root)
         End Using
         Return Root
     End Function
+
+    ''' <summary>
+    ''' No uninstall entry, native or under Wow6432Node.
+    ''' </summary>
+    Public Sub RemoveUninstallEntries()
+        Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\" & UninstallKey, False)
+        Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\Wow6432Node\" & UninstallKey, False)
+    End Sub
 
     ''' <summary>
     ''' A copy of the built program (src/bin/CONFIG/net48) in a folder of its own.

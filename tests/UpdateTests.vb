@@ -33,6 +33,21 @@ Public Class UpdateTests
     End Sub
 
     <Fact>
+    Public Sub UpdateWithNoInstallFoundKeepsTheWindow()
+        RemoveUninstallEntries()
+        ' In the test runner the form's load takes the unattended branch, which logs what it
+        ' does not find.
+        Dim Main As frmMain = My.Forms.frmMain
+        Main.Show()
+        Try
+            Main.Command2.PerformClick()
+            Assert.True(Main.Visible)
+        Finally
+            Main.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub DeleteProcessEndsTheProgramBeingUpdated()
         Dim Program As String = Path.Combine(NewFolder(), "eTDS2012_C")
         File.Copy("/bin/sleep", Program)
