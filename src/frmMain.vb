@@ -21,7 +21,7 @@ Friend Class frmMain
     ''' Set True once a default folder is found on a drive. From then on it skips the registry
     ''' lookup and the drive scan.
     ''' </summary>
-    Public PathNotFound As Boolean = False
+    Public DefaultPathFound As Boolean = False
 
     Private Sub cmdBrows_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdBrows.Click
         My.Forms.frmBrowse.ShowDialog()
@@ -197,7 +197,7 @@ repeat:
             End If
 
             Command2.Enabled = True
-            If PathNotFound = False Then
+            If DefaultPathFound = False Then
 
                 Try
                     FullPath = RegValueNew(RegistryHive.LocalMachine, "SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall\{08AAA9D4-1C22-4D62-BAC7-F53A587DD8A5}", "InstallLocation")
@@ -257,14 +257,14 @@ repeat:
             Dim drv As DriveInfo() = DriveInfo.GetDrives
             For Each d As DriveInfo In drv
                 Dim DefaultPath As String = Path.Combine(d.RootDirectory.ToString, "Program Files (x86)\Valrelix\eTDSReturns_Client\bin\Debug")
-                If PathNotFound = False And Directory.Exists(DefaultPath) Then
-                    PathNotFound = True
+                If DefaultPathFound = False And Directory.Exists(DefaultPath) Then
+                    DefaultPathFound = True
                     FullPath = DefaultPath & "\" & EXEName
                     If parameterstring <> "" Then
                         parameterstring = DefaultPath
                     End If
                     ' Jumps back to wait for the application again with the drive path.
-                    ' PathNotFound is already True, so the registry lookup is skipped and this
+                    ' DefaultPathFound is already True, so the registry lookup is skipped and this
                     ' jump can happen at most once.
                     GoTo repeat
                 End If
