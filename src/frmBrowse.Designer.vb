@@ -20,7 +20,7 @@ Partial Class frmBrowse
 	Public WithEvents cmdCancle As System.Windows.Forms.Button
 	Public WithEvents cmdOK As System.Windows.Forms.Button
 	Public WithEvents Drive As Microsoft.VisualBasic.Compatibility.VB6.DriveListBox
-	Public WithEvents Dir_Renamed As Microsoft.VisualBasic.Compatibility.VB6.DirListBox
+	Public WithEvents DirList As Microsoft.VisualBasic.Compatibility.VB6.DirListBox
 	Public WithEvents txtPath As System.Windows.Forms.TextBox
 	Public WithEvents Label7 As System.Windows.Forms.Label
 	'NOTE: The following procedure is required by the Windows Form Designer
@@ -33,7 +33,7 @@ Partial Class frmBrowse
 		Me.cmdCancle = New System.Windows.Forms.Button
 		Me.cmdOK = New System.Windows.Forms.Button
 		Me.Drive = New Microsoft.VisualBasic.Compatibility.VB6.DriveListBox
-		Me.Dir_Renamed = New Microsoft.VisualBasic.Compatibility.VB6.DirListBox
+		Me.DirList = New Microsoft.VisualBasic.Compatibility.VB6.DirListBox
 		Me.txtPath = New System.Windows.Forms.TextBox
 		Me.Label7 = New System.Windows.Forms.Label
 		Me.SuspendLayout()
@@ -68,16 +68,16 @@ Partial Class frmBrowse
 		Me.Drive.Name = "Drive"
 		Me.Drive.Size = New System.Drawing.Size(281, 21)
 		Me.Drive.TabIndex = 2
-		Me.Dir_Renamed.BackColor = System.Drawing.Color.White
-		Me.Dir_Renamed.Cursor = System.Windows.Forms.Cursors.Default
-		Me.Dir_Renamed.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-		Me.Dir_Renamed.ForeColor = System.Drawing.SystemColors.WindowText
-		Me.Dir_Renamed.FormattingEnabled = True
-		Me.Dir_Renamed.IntegralHeight = False
-		Me.Dir_Renamed.Location = New System.Drawing.Point(14, 57)
-		Me.Dir_Renamed.Name = "Dir_Renamed"
-		Me.Dir_Renamed.Size = New System.Drawing.Size(281, 171)
-		Me.Dir_Renamed.TabIndex = 1
+		Me.DirList.BackColor = System.Drawing.Color.White
+		Me.DirList.Cursor = System.Windows.Forms.Cursors.Default
+		Me.DirList.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.DirList.ForeColor = System.Drawing.SystemColors.WindowText
+		Me.DirList.FormattingEnabled = True
+		Me.DirList.IntegralHeight = False
+		Me.DirList.Location = New System.Drawing.Point(14, 57)
+		Me.DirList.Name = "DirList"
+		Me.DirList.Size = New System.Drawing.Size(281, 171)
+		Me.DirList.TabIndex = 1
 		Me.txtPath.AcceptsReturn = True
 		Me.txtPath.BackColor = System.Drawing.Color.White
 		Me.txtPath.Cursor = System.Windows.Forms.Cursors.IBeam
@@ -110,7 +110,7 @@ Partial Class frmBrowse
 		Me.Controls.Add(Me.cmdCancle)
 		Me.Controls.Add(Me.cmdOK)
 		Me.Controls.Add(Me.Drive)
-		Me.Controls.Add(Me.Dir_Renamed)
+		Me.Controls.Add(Me.DirList)
 		Me.Controls.Add(Me.txtPath)
 		Me.Controls.Add(Me.Label7)
 		Me.Cursor = System.Windows.Forms.Cursors.Default

@@ -60,16 +60,16 @@ Friend Class frmBrowse
 		
 	End Sub
 	
-	Private Sub Dir_Renamed_Change(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Dir_Renamed.Change
+	Private Sub DirList_Change(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles DirList.Change
 		On Error Resume Next
-		Me.txtPath.Text = Me.Dir_Renamed.Path
+		Me.txtPath.Text = Me.DirList.Path
 	End Sub
 	
 	Private Sub Drive_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Drive.SelectedIndexChanged
 		On Error Resume Next
 		' Setting the folder list's path raises its Change event, which copies the path into
 		' txtPath.
-		Me.Dir_Renamed.Path = Me.Drive.Drive
+		Me.DirList.Path = Me.Drive.Drive
 	End Sub
 
 	Private Sub frmBrowse_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
@@ -87,9 +87,9 @@ Friend Class frmBrowse
         If UCase(VB.Right(Trim(FullPath), Len(Trim(EXEName)))) = UCase(EXEName) Then
             ' Cuts just before the executable name and keeps the backslash, e.g. "D:\X\a.exe"
             ' gives "D:\X\".
-            Me.Dir_Renamed.Path = VB.Left(Trim(FullPath), InStr(Trim(UCase(FullPath)), UCase(EXEName)) - 1)
+            Me.DirList.Path = VB.Left(Trim(FullPath), InStr(Trim(UCase(FullPath)), UCase(EXEName)) - 1)
         Else
-            Me.Dir_Renamed.Path = VB.Left(Trim(FullPath), InStr(Trim(UCase(FullPath)), UCase(NewExeName)) - 1)
+            Me.DirList.Path = VB.Left(Trim(FullPath), InStr(Trim(UCase(FullPath)), UCase(NewExeName)) - 1)
         End If
 
     End Sub

@@ -25,7 +25,7 @@ Public Class BrowseTests
     End Sub
 
     Private Sub ChooseFolder(ByVal Folder As String)
-        Browse.Dir_Renamed.Path = Folder
+        Browse.DirList.Path = Folder
         Browse.cmdOK.PerformClick()
     End Sub
 
