@@ -126,7 +126,7 @@ Friend Class frmMain
             If parameterstring = "" Then
                 MsgBox(ex.Message)
             Else
-                WriteDataToFile(ex.Message.ToString())
+                WriteDataToFile(ex.Message)
             End If
         End Try
     End Sub
@@ -209,7 +209,7 @@ repeat:
                     End If
 
                 Catch ex As Exception
-                    WriteDataToFile(ex.Message.ToString())
+                    WriteDataToFile(ex.Message)
                 End Try
             End If
 
@@ -224,10 +224,8 @@ repeat:
                 WriteDataToFile("FullPath Application.StartupPath : " + FullPath)
             End If
             WriteDataToFile("FullPath : " & FullPath)
-            Dim pos As Integer = 0
-            Dim destinationpath As String = ""
-            pos = FullPath.LastIndexOf("\")
-            destinationpath = FullPath.Substring(0, pos + 1)
+            Dim pos As Integer = FullPath.LastIndexOf("\")
+            Dim destinationpath As String = FullPath.Substring(0, pos + 1)
             WriteDataToFile("DestinationPath :" & destinationpath)
             WriteDataToFile("FullPath :" & FullPath)
             If parameterstring = "" Then
@@ -246,9 +244,9 @@ repeat:
             Me.Cursor = System.Windows.Forms.Cursors.Default
         Catch ex As Exception
             If parameterstring = "" Then
-                MsgBox(ex.Message.ToString() & " : Unable to Locate path. Please browse manually.", MsgBoxStyle.Information)
+                MsgBox(ex.Message & " : Unable to Locate path. Please browse manually.", MsgBoxStyle.Information)
             Else
-                WriteDataToFile(ex.Message.ToString())
+                WriteDataToFile(ex.Message)
             End If
         End Try
         ' Text1 is cleared at load and only filled in interactive mode, when the lookup threw no
@@ -295,7 +293,6 @@ repeat:
         Try
 
             objRegKey = objParent.OpenSubKey(Key)
-            Dim subkey As String() = objRegKey.GetValueNames()
             If objRegKey Is Nothing = False Then
                 sAns = objRegKey.GetValue(slocation, "")
                 objRegKey.Close()
